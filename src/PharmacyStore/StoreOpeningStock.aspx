@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="StoreOpeningStock.aspx.vb" Inherits="PharmacyStore_StoreOpeningStock" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="StoreOpeningStock.aspx.vb" Inherits="PharmacyStore_StoreOpeningStock" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 <html xmlns="http://www.w3.org/1999/xhtml">
@@ -68,7 +68,7 @@
   
         <asp:ScriptManager ID="ScriptManager1" runat="server"></asp:ScriptManager>
       
-            <asp:UpdateProgress ID="divLoadMessage" runat="server" style="display: none">
+            <asp:UpdateProgress ID="divLoadMessage" runat="server">
                 <ProgressTemplate>
                     <div class="divLoadStatus" >
                         Processing.. Please Wait...
