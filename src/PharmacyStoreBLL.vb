@@ -18,6 +18,21 @@ Namespace Cylaza.Sysatro.CAS.Domain
                             "WHERE (@p1 = '' OR MEDDESC.IT_CODE = @p1) " + sSearch + " ORDER BY MEDDESC.ITC_DESC", storeCounter, itemCode)
         End Function
 
+        'groups and categories whose name holds the typed text, for the page's lookup.
+        Public Function GetGroups(ByVal text As String) As DataTable
+            Return GetTable("SELECT MG_CODE, MG_DESC FROM MEDGROUP WHERE MG_DESC ILIKE '%' || @p0 || '%' ORDER BY MG_DESC", text)
+        End Function
+
+        Public Function GetCategories(ByVal text As String) As DataTable
+            Return GetTable("SELECT MC_CODE, MC_DESC FROM MEDCATEGORY WHERE MC_DESC ILIKE '%' || @p0 || '%' ORDER BY MC_DESC", text)
+        End Function
+
+        'writes the store's opening stock of the item, inserting or updating its stock row.
+        Public Sub SaveOpeningStock(ByVal storeCounter As String, ByVal itemCode As String, ByVal qty As Decimal, ByVal value As Decimal)
+            GetTable("INSERT INTO STORESTOCK (ST_STORE, IT_CODE, ST_QTY, ST_VALUE) VALUES (@p0, @p1, @p2, @p3) " +
+                     "ON CONFLICT (ST_STORE, IT_CODE) DO UPDATE SET ST_QTY = @p2, ST_VALUE = @p3", storeCounter, itemCode, qty, value)
+        End Sub
+
         Private Function GetTable(ByVal sql As String, ByVal ParamArray values() As Object) As DataTable
             Dim dt As New DataTable
             Using con As New NpgsqlConnection(ConfigurationManager.ConnectionStrings("PharmacyStore").ConnectionString)

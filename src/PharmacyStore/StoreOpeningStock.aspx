@@ -8,6 +8,33 @@
     <link href="../jqueryui/css/cupertino/jquery-ui-1.10.0.custom.css" rel="stylesheet" type="text/css" />
     <link href="../jqueryui/css/listbox.css" rel="stylesheet" />
     <script src="../jqueryui/js/listbox.js"></script>
+    <script>
+        function ShowError(title, message) {
+            document.getElementById('divError').innerHTML = '<b>' + title + '</b>: ' + message;
+        }
+        var pageNo = 0;
+        function setPageNation(page) {
+            var rows = document.querySelectorAll('#OpeningStockItemDiv tr.TableData'), size = 10;
+            pageNo = page || 0;
+            for (var i = 0; i < rows.length; i++) rows[i].style.display = Math.floor(i / size) == pageNo ? '' : 'none';
+            document.getElementById('divPager').innerHTML =
+                (pageNo > 0 ? '<input type="button" class="prvbtn" value="Previous" onclick="setPageNation(pageNo - 1)" />' : '') +
+                ((pageNo + 1) * size < rows.length ? '<input type="button" class="nxtbtn" value="Next" onclick="setPageNation(pageNo + 1)" />' : '');
+        }
+        function SetFocus() {
+            document.getElementById('txtGroup').focus();
+        }
+        document.addEventListener('keydown', function (e) {
+            var button = e.altKey && { r: 'btnSearch', c: 'btnClear' }[e.key.toLowerCase()];
+            if (button) { e.preventDefault(); document.getElementById(button).click(); }
+        });
+        document.addEventListener('click', function (e) {
+            if (!e.target.classList.contains('EditClass')) return;
+            var frame = document.getElementById('frmOpeningStockEntry');
+            frame.src = 'OpeningStockEntry.aspx?ItemCode=' + encodeURIComponent(e.target.getAttribute('data-id'));
+            frame.style.display = '';
+        });
+    </script>
     
     <link href="../css/EMRStyle.css" rel="stylesheet" type="text/css" />
     <link href="../css/EMRPatientRecord.css" rel="stylesheet" type="text/css" />
@@ -79,6 +106,7 @@
              <div style="width:100%;float: left;box-sizing:border-box">
                 <asp:UpdatePanel ID="UpdatePanel1" runat="server">
                     <ContentTemplate>
+                    <div id="divError" class="alertdivcontent"></div>
              <div   class="LGBorder" style="border-top-style:none;box-sizing:border-box; border-style: solid; height: 8%; width: 100%;">
                         <table style="width: 100%">
                             <tr>
@@ -108,7 +136,9 @@
                     <div id="OpeningStockItemDiv" runat="server" class="LGBorder" style="box-sizing:border-box; border-style: solid;height: 80%;width: 100%;padding:2px">
                         <asp:Repeater runat="server" ID="rptrItems">
                             <HeaderTemplate>
-                                
+                                <table style="width:100%">
+                                <thead><tr class="headerstyles"><th>#</th><th>Item</th><th>Group</th><th>Category</th><th>Stock Qty</th><th>Stock Value</th><th>Edit</th><th></th></tr></thead>
+                                <tbody>
                             </HeaderTemplate>
                             <ItemTemplate>
                                 <tr class="TableData"   id="lstrow" style="width:100%;color: black;font-size: 12px;">
@@ -145,6 +175,7 @@
                                 </table>
                             </FooterTemplate>
                         </asp:Repeater>
+                        <div id="divPager"></div>
                     </div>
 
                     <input type="button" id="btnRefersh" runat="server" style="display: none"  />
