@@ -33,7 +33,7 @@ Public Class Site
         Dim form As New Dictionary(Of String, String)
         For Each m As Match In Regex.Matches(Html, "<input [^>]*>")
             Dim name = Regex.Match(m.Value, "name=""([^""]+)""").Groups(1).Value
-            If name <> "" And Not m.Value.Contains("type=""button""") And Not m.Value.Contains("type=""submit""") Then
+            If name <> "" And Not m.Value.Contains("type=""button""") Then
                 form(name) = WebUtility.HtmlDecode(Regex.Match(m.Value, "value=""([^""]*)""").Groups(1).Value)
             End If
         Next
