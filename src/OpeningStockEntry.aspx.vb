@@ -40,6 +40,7 @@ Partial Public Class PharmacyStore_OpeningStockEntry
             _genFun.RunScript(Me, "parent.document.getElementById('frmOpeningStockEntry').style.display = 'none'; parent.document.getElementById('btnRefersh').click();", True)
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " + Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + HttpContext.Current.Request.RawUrl, ex, "", "")
+            lblMessage.InnerText = "Unable to save the opening stock, please try again"
         End Try
     End Sub
 

@@ -83,6 +83,8 @@ Partial Public Class PharmacyStore_StoreOpeningStock
             End If
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " + Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + HttpContext.Current.Request.RawUrl, ex, "", "")
+            OpeningStockItemDiv.Visible = False
+            _genFun.RunScript(Me, "ShowError('Error','Unable to load the items, please try again');", True)
         End Try
     End Sub
 
