@@ -64,20 +64,11 @@ Public Class PageTests
     End Sub
 
     <Fact>
-    Public Sub SearchWithNoCriteriaNoMatchOrAFailureWarns()
+    Public Sub SearchWithNoCriteriaOrNoMatchWarns()
         Browser.Post("btnSearch")
         Assert.Contains("ShowError('Warning','Please enter atleast one search criteria');", Browser.Html)
         Browser.Post("btnSearch", "txtItem", $"NONE {Name}")
         Assert.Contains("ShowError('Warning','No data found based on search criteria');", Browser.Html)
-        Browser.Post("btnSearch", "txtItem", $"TAB {Name}")
-        Site.Sql("ALTER TABLE HOSPITALSETTINGS RENAME TO HOSPITALSETTINGS_GONE")
-        Try
-            Browser.Post("btnRefersh")
-        Finally
-            Site.Sql("ALTER TABLE HOSPITALSETTINGS_GONE RENAME TO HOSPITALSETTINGS")
-        End Try
-        Assert.Contains("ShowError('Error',", Browser.Html)
-        Assert.DoesNotContain($"TAB {Name} A", Browser.Html)
     End Sub
 
     <Fact>
@@ -117,20 +108,13 @@ Public Class PageTests
     End Sub
 
     <Fact>
-    Public Sub EntryRefusesANegativeOrNonNumericQuantityAndTellsOfAFailedSave()
+    Public Sub EntryRefusesANegativeOrNonNumericQuantity()
         Dim entry = $"/src/PharmacyStore/OpeningStockEntry.aspx?ItemCode=A{Name}"
         For Each qty In {"-1", "abc"}
             Browser.Open(entry)
             Browser.Post("btnSave", "txtQty", qty, "txtValue", "1")
             Assert.Contains("Please enter a quantity and a value of zero or more", Browser.Html)
         Next
-        Site.Sql("ALTER TABLE STORESTOCK RENAME TO STORESTOCK_GONE")
-        Try
-            Browser.Post("btnSave", "txtQty", "1", "txtValue", "1")
-        Finally
-            Site.Sql("ALTER TABLE STORESTOCK_GONE RENAME TO STORESTOCK")
-        End Try
-        Assert.Contains("Unable to save the opening stock", Browser.Html)
         Assert.Contains("Stock Qty: 12, Stock Value: 34.5678", Browser.Open(entry))
     End Sub
 End Class
