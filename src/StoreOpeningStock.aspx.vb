@@ -23,8 +23,7 @@ Partial Public Class PharmacyStore_StoreOpeningStock
                 ClearAll()
                 OpeningStockItemDiv.Visible = False
                 Dim dt As DataTable
-                Dim dBLL As New PharmacyStoreBLL
-                dt = dBLL.GetInventorySettingsForHospital
+                dt = _PharmacyStoreBLL.GetInventorySettingsForHospital
                 If dt.Rows.Count > 0 Then
                     InveDecimal = CInt(dt.Rows(0)("HON_INVENTORYDECIMAL"))
                     ADecimal = CInt(dt.Rows(0)("HON_DECIMAL"))
@@ -48,8 +47,7 @@ Partial Public Class PharmacyStore_StoreOpeningStock
             End If
 
             Dim dt As DataTable
-            Dim dBLL As New PharmacyStoreBLL
-            dt = dBLL.GetInventorySettingsForHospital
+            dt = _PharmacyStoreBLL.GetInventorySettingsForHospital
             If dt.Rows.Count > 0 Then
                 InveDecimal = CInt(dt.Rows(0)("HON_INVENTORYDECIMAL"))
                 ADecimal = CInt(dt.Rows(0)("HON_DECIMAL"))
